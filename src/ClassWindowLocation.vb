@@ -46,6 +46,7 @@ Public Class ClassWindowLocation
                     form.WindowState = FormWindowState.Maximized
                 Else
                     If (x > 0) Then
+                        form.StartPosition = FormStartPosition.Manual
                         form.Location = New System.Drawing.Point(x, y)
                         form.Size = New System.Drawing.Size(w, h)
                     End If
