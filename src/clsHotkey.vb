@@ -9,6 +9,7 @@ Public Class clsHotkey
 
     Private Const WM_HOTKEY As Integer = &H312
     Private ReadOnly _form As Form
+    Private _hwnd As IntPtr
 
     Public Event HotKeyPressed(ByVal HotKeyID As String)
 
@@ -28,22 +29,25 @@ Public Class clsHotkey
 
     Public Sub New(ByVal form As Form)
         _form = form
-        Application.AddMessageFilter(Me)
     End Sub
 
     Public Sub AddHotKey(ByVal Key As Keys, ByVal Modifier As MODKEY, ByVal HotKeyID As Integer)
-        If Not RegisterHotKey(_form.Handle, HotKeyID, Modifier, Key) Then
+        _hwnd = _form.Handle
+        If RegisterHotKey(_hwnd, HotKeyID, Modifier, Key) Then
+            Application.AddMessageFilter(Me)
+        Else
             clsLogger.Add("Hotkey " & Modifier.ToString & "+" & Key.ToString & " could not be registered", True)
         End If
     End Sub
 
     Public Sub RemoveHotKey(ByVal HotKeyID As Integer)
-        UnregisterHotKey(_form.Handle, HotKeyID)
+        Application.RemoveMessageFilter(Me)
+        UnregisterHotKey(_hwnd, HotKeyID)
     End Sub
 
-    ''' <summary>WM_HOTKEY is posted to the form's window; its wParam is the hotkey's id.</summary>
+    ''' <summary>WM_HOTKEY is posted to the window that the hotkey was registered for; its wParam is the hotkey's id.</summary>
     Public Function PreFilterMessage(ByRef m As Message) As Boolean Implements IMessageFilter.PreFilterMessage
-        If m.Msg = WM_HOTKEY AndAlso m.HWnd = _form.Handle Then
+        If m.Msg = WM_HOTKEY AndAlso m.HWnd = _hwnd Then
             RaiseEvent HotKeyPressed(m.WParam.ToString)
             Return True
         End If

@@ -2,7 +2,8 @@
  * It does over X11 what LanbeLio's P/Invokes ask. Clipboard listeners hear of a new owner of CLIPBOARD
  * (XFixes) as WM_CLIPBOARDUPDATE; hotkeys are keys grabbed on the root window, heard as WM_HOTKEY. A
  * message goes to a Mono window as a ClientMessage of the atom "_SWF_PostMessageAtom", which Mono's
- * X11 driver turns into a posted window message. */
+ * X11 driver turns into a posted window message. As in Windows, a destroyed window loses its hotkeys
+ * and its clipboard listening. */
 #include <X11/Xlib.h>
 #include <X11/Xatom.h>
 #include <X11/Xutil.h>
@@ -25,6 +26,8 @@ static pthread_once_t once = PTHREAD_ONCE_INIT;
 static int grab_failed;
 /* NumLock and CapsLock must not stop a hotkey. */
 static const unsigned lock_masks[] = { 0, LockMask, Mod2Mask, LockMask | Mod2Mask };
+
+static void grab(HotKey *key, int on);
 
 static void post_message(intptr_t hwnd, long msg, long wparam, long lparam)
 {
@@ -53,6 +56,11 @@ static void *event_loop(void *unused)
             if (ev.type == fixes_event + XFixesSelectionNotify) {
                 for (int i = 0; i < MAX_ENTRIES; i++)
                     if (listeners[i]) post_message(listeners[i], WM_CLIPBOARDUPDATE, 0, 0);
+            } else if (ev.type == DestroyNotify) {
+                for (int i = 0; i < MAX_ENTRIES; i++) {
+                    if (listeners[i] == (intptr_t)ev.xdestroywindow.window) listeners[i] = 0;
+                    if (hotkeys[i].hwnd == (intptr_t)ev.xdestroywindow.window) grab(&hotkeys[i], 0), hotkeys[i].hwnd = 0;
+                }
             } else if (ev.type == KeyPress) {
                 unsigned state = ev.xkey.state & ~(LockMask | Mod2Mask);
                 for (int i = 0; i < MAX_ENTRIES; i++)
@@ -91,6 +99,8 @@ int AddClipboardFormatListener(intptr_t hwnd)
     int done = 0;
     for (int i = 0; i < MAX_ENTRIES && !done; i++)
         if (!listeners[i]) listeners[i] = hwnd, done = 1;
+    XSelectInput(dpy, (Window)hwnd, StructureNotifyMask);
+    XFlush(dpy);
     XUnlockDisplay(dpy);
     return done;
 }
@@ -151,7 +161,7 @@ int RegisterHotKey(intptr_t hwnd, int id, unsigned mods, unsigned vk)
         XSync(dpy, False);
         XSetErrorHandler(previous);
         if (grab_failed) grab(&key, 0), slot = -1;
-        else hotkeys[slot] = key;
+        else hotkeys[slot] = key, XSelectInput(dpy, (Window)hwnd, StructureNotifyMask);
         XFlush(dpy);
     }
     XUnlockDisplay(dpy);
