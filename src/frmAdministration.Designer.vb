@@ -27,6 +27,8 @@ Partial Class frmAdministration
         Me.lblUsers = New System.Windows.Forms.Label()
         Me.clbUsers = New System.Windows.Forms.CheckedListBox()
         Me.btnSave = New System.Windows.Forms.Button()
+        Me.btnNew = New System.Windows.Forms.Button()
+        Me.btnDelete = New System.Windows.Forms.Button()
         CType(Me.dgvProfiles, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.SuspendLayout()
         '
@@ -35,6 +37,7 @@ Partial Class frmAdministration
         Me.dgvProfiles.Anchor = CType((((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
             Or System.Windows.Forms.AnchorStyles.Left) _
             Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.dgvProfiles.AllowUserToAddRows = False
         Me.dgvProfiles.AutoSizeColumnsMode = System.Windows.Forms.DataGridViewAutoSizeColumnsMode.Fill
         Me.dgvProfiles.Location = New System.Drawing.Point(12, 12)
         Me.dgvProfiles.MultiSelect = False
@@ -72,11 +75,33 @@ Partial Class frmAdministration
         Me.btnSave.Text = "Profile speichern"
         Me.btnSave.UseVisualStyleBackColor = True
         '
+        'btnNew
+        '
+        Me.btnNew.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
+        Me.btnNew.Location = New System.Drawing.Point(12, 297)
+        Me.btnNew.Name = "btnNew"
+        Me.btnNew.Size = New System.Drawing.Size(150, 29)
+        Me.btnNew.TabIndex = 4
+        Me.btnNew.Text = "Neues Profil"
+        Me.btnNew.UseVisualStyleBackColor = True
+        '
+        'btnDelete
+        '
+        Me.btnDelete.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
+        Me.btnDelete.Location = New System.Drawing.Point(168, 297)
+        Me.btnDelete.Name = "btnDelete"
+        Me.btnDelete.Size = New System.Drawing.Size(150, 29)
+        Me.btnDelete.TabIndex = 5
+        Me.btnDelete.Text = "Profil löschen"
+        Me.btnDelete.UseVisualStyleBackColor = True
+        '
         'frmAdministration
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.ClientSize = New System.Drawing.Size(760, 338)
+        Me.Controls.Add(Me.btnDelete)
+        Me.Controls.Add(Me.btnNew)
         Me.Controls.Add(Me.btnSave)
         Me.Controls.Add(Me.clbUsers)
         Me.Controls.Add(Me.lblUsers)
@@ -95,4 +120,6 @@ Partial Class frmAdministration
     Friend WithEvents lblUsers As System.Windows.Forms.Label
     Friend WithEvents clbUsers As System.Windows.Forms.CheckedListBox
     Friend WithEvents btnSave As System.Windows.Forms.Button
+    Friend WithEvents btnNew As System.Windows.Forms.Button
+    Friend WithEvents btnDelete As System.Windows.Forms.Button
 End Class

@@ -55,6 +55,15 @@ Public Class frmAdministration
         Profile("USERS") = Users
     End Sub
 
+    Private Sub btnNew_Click(sender As Object, e As EventArgs) Handles btnNew.Click
+        DT_PROFILES.Rows.Add(DT_PROFILES.NewRow())
+        dgvProfiles.CurrentCell = dgvProfiles.Rows(dgvProfiles.Rows.Count - 1).Cells("PROC_NAME")
+    End Sub
+
+    Private Sub btnDelete_Click(sender As Object, e As EventArgs) Handles btnDelete.Click
+        If Current_Profile() IsNot Nothing Then Current_Profile().Delete()
+    End Sub
+
     ''' <summary>
     ''' Saves every changed profile and its users. A statement that the database refuses shows its
     ''' message; that profile and the ones after it keep their changes.
