@@ -120,6 +120,8 @@ Public Class frmMain
     Private Sub frmMain_FormClosing(sender As Object, e As FormClosingEventArgs) Handles MyBase.FormClosing
 
         clsLogger.Add(">> Logout time: " & Now.ToString, False)
+        ' The tray icon goes with the window, so that none is left behind for the end of the process.
+        NotifyIconMain.Visible = False
 
         ' An invalid user skips every step below, so there is no database logout, no hotkey
         ' removal and no temp-file deletion.
