@@ -50,7 +50,7 @@ Public Class ClipboardTests
                      Assert.Contains("windream search: " & CURRENT_WD_TEMPSEARCH, Searches())
                      Terminal.Kill()
                  End Using
-                 Close_Main(Main)
+                 Main.Close()
                  Assert.False(File.Exists(CURRENT_WD_TEMPSEARCH))
              End Sub)
     End Sub
@@ -78,7 +78,7 @@ Public Class ClipboardTests
                      Assert.True(WaitFor(Function() Searches().Contains("Suche nach: 12345"), 5))
                      Terminal.Kill()
                  End Using
-                 Close_Main(Main)
+                 Main.Close()
              End Sub)
     End Sub
 

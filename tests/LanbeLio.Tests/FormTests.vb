@@ -30,26 +30,37 @@ Public Class FormTests
     End Sub
 
     <Fact>
-    Public Sub Administration_SavesAProfileForTheUser_AndKeepsARefusedOne()
+    Public Sub Administration_SavesAndDeletesAProfileOfTheUser_AndKeepsARefusedOne()
         OnUi(Sub()
                  Fresh_Database()
                  USER_GUID = 1
                  clsDatabase.GUI = True ' as ClassInit.InitDatabase sets it at the start
                  Using Form As New frmAdministration
                      Form.Show()
-                     Dim Profiles As DataTable = Form.dgvProfiles.DataSource
-                     Profiles.Rows.Add(Nothing, "xterm", "\d{5}", "/tmp/order.wdf")
-                     Form.dgvProfiles.CurrentCell = Form.dgvProfiles.Rows(0).Cells("PROC_NAME")
+                     Form.btnNew.PerformClick()
+                     Form.dgvProfiles.CurrentRow.Cells("PROC_NAME").Value = "xterm"
+                     Form.dgvProfiles.CurrentRow.Cells("REGEX_EXPRESSION").Value = "\d{5}"
+                     Form.dgvProfiles.CurrentRow.Cells("WD_SEARCH").Value = "/tmp/order.wdf"
                      Form.clbUsers.SetItemChecked(0, True)
                      Form.btnSave.PerformClick()
-                     Profiles.Rows.Add(Nothing, Nothing, "\d{3}", "/tmp/other.wdf")
+                     clsHotkey.Refresh_Profile_Links()
+                     Assert.Equal({"xterm", "\d{5}", "/tmp/order.wdf"}, Assert.Single(DT_USER_PROFILES.Rows.Cast(Of DataRow)).ItemArray)
+
+                     Form.btnNew.PerformClick()
+                     Form.dgvProfiles.CurrentRow.Cells("REGEX_EXPRESSION").Value = "\d{3}"
+                     Form.dgvProfiles.CurrentRow.Cells("WD_SEARCH").Value = "/tmp/other.wdf"
                      Form.btnSave.PerformClick()
                      Assert.Contains("NOT NULL constraint failed: TBCS_PROFILES.PROC_NAME", AllMessages())
-                     Assert.Equal(DataRowState.Added, Profiles.Rows(1).RowState)
+                     Assert.Equal(DataRowState.Added, DirectCast(Form.dgvProfiles.CurrentRow.DataBoundItem, DataRowView).Row.RowState)
+
+                     Form.btnDelete.PerformClick()
+                     Form.dgvProfiles.CurrentCell = Form.dgvProfiles.Rows(0).Cells("PROC_NAME")
+                     Form.btnDelete.PerformClick()
+                     Form.btnSave.PerformClick()
                  End Using
                  clsHotkey.Refresh_Profile_Links()
-                 Dim Profile As DataRow = Assert.Single(DT_USER_PROFILES.Rows.Cast(Of DataRow))
-                 Assert.Equal({"xterm", "\d{5}", "/tmp/order.wdf"}, Profile.ItemArray)
+                 Assert.Empty(DT_USER_PROFILES.Rows)
+                 Assert.Equal(0L, Scalar("SELECT COUNT(*) FROM TBCS_USER_PROFILE"))
              End Sub)
     End Sub
 

@@ -21,7 +21,7 @@ Public Class StartTests
 
                  Dim Search_Copy As String = Path.GetTempFileName()
                  TEMP_FILES.Add(Search_Copy)
-                 Close_Main(Main)
+                 Main.Close()
                  Assert.False(Scalar("SELECT LOGGED_IN FROM TBDD_USER WHERE GUID = 1"))
                  Assert.Equal(0L, Scalar("SELECT COUNT(*) FROM TBDD_USER_MODULE_LOG_IN"))
                  Assert.False(File.Exists(Search_Copy))
@@ -58,7 +58,7 @@ Public Class StartTests
                  Double_Click.Invoke(Main, {Main.NotifyIconMain, EventArgs.Empty})
                  Main.MinimierenToolStripMenuItem.PerformClick()
                  Assert.False(Main.Visible)
-                 Close_Main(Main)
+                 Main.Close()
              End Sub)
     End Sub
 End Class

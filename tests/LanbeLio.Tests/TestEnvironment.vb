@@ -113,15 +113,6 @@ Friend Module TestEnvironment
         Return Main
     End Function
 
-    ''' <summary>
-    ''' Closes the main window as the user does. Its tray icon is hidden first: Mono finalizes a
-    ''' disposed NotifyIcon that is still visible and crashes at the end of the run.
-    ''' </summary>
-    Public Sub Close_Main(Main As frmMain)
-        Main.NotifyIconMain.Visible = False
-        If Not Main.IsDisposed Then Main.Close()
-    End Sub
-
     ''' <summary>Runs an X11 tool (xdotool, xterm) and gives its output.</summary>
     Public Function Run_Tool(Program As String, Arguments As String) As String
         Using Tool As Process = Process.Start(New ProcessStartInfo(Program, Arguments) With {.UseShellExecute = False, .RedirectStandardOutput = True})
