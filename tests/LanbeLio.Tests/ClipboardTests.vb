@@ -30,6 +30,13 @@ Public Class ClipboardTests
         Return Log_Text().Split({"Clipboard-Watcher fired"}, StringSplitOptions.None).Length
     End Function
 
+    ''' <summary>An xterm, the program that the profile names, and its X window.</summary>
+    Private Function Start_Terminal(ByRef Window As String) As Process
+        Dim Terminal As Process = Process.Start(New ProcessStartInfo("xterm") With {.UseShellExecute = False})
+        Window = Run_Tool("xdotool", "search --sync --pid " & Terminal.Id).Split(CChar(vbLf))(0)
+        Return Terminal
+    End Function
+
     Private Function Searches() As String
         Return If(File.Exists(Windream_Log), File.ReadAllText(Windream_Log), "")
     End Function
@@ -38,8 +45,8 @@ Public Class ClipboardTests
     Public Sub Copy_InTheProfilesProgram_OpensItsSearchWithTheMatch()
         OnUi(Sub()
                  Dim Main As frmMain = Start_With_Profile()
-                 Using Terminal As Process = Process.Start(New ProcessStartInfo("xterm") With {.UseShellExecute = False})
-                     Dim Window As String = Run_Tool("xdotool", "search --sync --pid " & Terminal.Id).Split(CChar(vbLf))(0)
+                 Dim Window As String = Nothing
+                 Using Terminal As Process = Start_Terminal(Window)
                      Copy_In(Window, "no number")
                      Assert.Contains("No regex-match for cliboardtext", Log_Text())
                      Copy_In(Main.Handle.ToString, "Order 54321")
@@ -59,8 +66,8 @@ Public Class ClipboardTests
     Public Sub CtrlT_PausesAndResumesWatching_AsTheTrayItemDoes()
         OnUi(Sub()
                  Dim Main As frmMain = Start_With_Profile()
-                 Using Terminal As Process = Process.Start(New ProcessStartInfo("xterm") With {.UseShellExecute = False})
-                     Dim Window As String = Run_Tool("xdotool", "search --sync --pid " & Terminal.Id).Split(CChar(vbLf))(0)
+                 Dim Window As String = Nothing
+                 Using Terminal As Process = Start_Terminal(Window)
                      Run_Tool("xdotool", "key t")
                      Run_Tool("xdotool", "key ctrl+t")
                      Assert.True(WaitFor(Function() Not MONITORING_ACTIVE, 5))
