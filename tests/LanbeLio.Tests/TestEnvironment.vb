@@ -11,6 +11,7 @@ Friend Module TestEnvironment
     Private ReadOnly Handled As New HashSet(Of Form)
     Private Marshaler As Control
     Private Closer As Timer
+    Private Dialog_Failure As Exception
 
     Private Sub Start()
         If Marshaler IsNot Nothing Then Exit Sub
@@ -49,6 +50,7 @@ Friend Module TestEnvironment
     Public Sub OnUi(Body As Action)
         Start()
         Dim Failure As Exception = Nothing
+        Dialog_Failure = Nothing
         Marshaler.Invoke(New MethodInvoker(Sub()
                                                Try
                                                    Body()
@@ -56,7 +58,28 @@ Friend Module TestEnvironment
                                                    Failure = ex
                                                End Try
                                            End Sub))
+        If Failure Is Nothing Then Failure = Dialog_Failure
         If Failure IsNot Nothing Then Runtime.ExceptionServices.ExceptionDispatchInfo.Capture(Failure).Throw()
+    End Sub
+
+    ''' <summary>
+    ''' Uses the form of type T as a user would once the program has opened it, a dialog say, then
+    ''' closes it; a failure in Use fails the test.
+    ''' </summary>
+    Public Sub When_Open(Of T As Form)(Use As Action(Of T))
+        Dim Watch As New Windows.Forms.Timer With {.Interval = 100}
+        AddHandler Watch.Tick, Sub()
+                                   Dim Open_Form As T = Application.OpenForms.OfType(Of T).FirstOrDefault()
+                                   If Open_Form Is Nothing OrElse Not Open_Form.Visible Then Exit Sub
+                                   Watch.Stop()
+                                   Try
+                                       Use(Open_Form)
+                                   Catch ex As Exception
+                                       Dialog_Failure = ex
+                                   End Try
+                                   If Open_Form.Visible Then Open_Form.Close()
+                               End Sub
+        Watch.Start()
     End Sub
 
     Public Function WaitFor(Condition As Func(Of Boolean), Optional Seconds As Integer = 15) As Boolean
