@@ -18,9 +18,6 @@ Public Class clsSearch
             CURRENT_WD_TEMPSEARCH = Path.Combine(Path.GetTempPath(), Path.GetFileNameWithoutExtension(WD_SEARCH) & "_" & Guid.NewGuid.ToString("N") & Path.GetExtension(WD_SEARCH))
             File.WriteAllText(CURRENT_WD_TEMPSEARCH, Search.Replace("@CLIPBOARD", CURR_MATCH_RESULT), SearchEncoding)
             TEMP_FILES.Add(CURRENT_WD_TEMPSEARCH)
-            If Not LogErrorsOnly Then
-                clsLogger.Add(" >> windream search '" & WD_SEARCH & "' started for '" & CURR_MATCH_RESULT & "'", False)
-            End If
             Process.Start(CURRENT_WD_TEMPSEARCH)
         Catch ex As Exception
             clsLogger.Add("Unexpected Error in RUN_WD_SEARCH: " & ex.Message, True)
