@@ -28,54 +28,44 @@ Public Class clsDatabase
     End Function
 
     Public Shared Function Return_Datatable(ByVal SQL As String, ByVal ShowMessage As Boolean, ByVal ParamArray Values() As Object) As DataTable
-        Try
-            Using Command = Create_Command(SQL, Values), Adapter As New SqliteDataAdapter(Command)
-                Dim Table As New DataTable
-                Adapter.Fill(Table)
-                Return Table
-            End Using
-        Catch ex As Exception
-            Report_Error("Return_Datatable", ex, SQL, ShowMessage)
-            Return Nothing
-        End Try
+        Return Run("Return_Datatable", SQL, ShowMessage, Values, Nothing, Function(Command)
+                                                                            Dim Table As New DataTable
+                                                                            Using Adapter As New SqliteDataAdapter(Command)
+                                                                                Adapter.Fill(Table)
+                                                                            End Using
+                                                                            Return Table
+                                                                        End Function)
     End Function
 
     Public Shared Function Execute_Scalar(ByVal SQL As String, ByVal ShowMessage As Boolean, ByVal ParamArray Values() As Object) As Object
-        Try
-            Using Command = Create_Command(SQL, Values)
-                Return Command.ExecuteScalar()
-            End Using
-        Catch ex As Exception
-            Report_Error("Execute_Scalar", ex, SQL, ShowMessage)
-            Return Nothing
-        End Try
+        Return Run("Execute_Scalar", SQL, ShowMessage, Values, Nothing, Function(Command) Command.ExecuteScalar())
     End Function
 
     Public Shared Function Execute_non_Query(ByVal SQL As String, ByVal ShowMessage As Boolean, ByVal ParamArray Values() As Object) As Boolean
-        Try
-            Using Command = Create_Command(SQL, Values)
-                Command.ExecuteNonQuery()
-                Return True
-            End Using
-        Catch ex As Exception
-            Report_Error("Execute_non_Query", ex, SQL, ShowMessage)
-            Return False
-        End Try
+        Return Run("Execute_non_Query", SQL, ShowMessage, Values, False, Function(Command)
+                                                                           Command.ExecuteNonQuery()
+                                                                           Return True
+                                                                       End Function)
     End Function
 
     ''' <summary>
-    ''' The values are bound in order to @p0, @p1, ... in the statement. The command's connection is
-    ''' closed with it.
+    ''' Runs the statement on a connection of its own, with the values bound in order to @p0, @p1, ...;
+    ''' an error is reported and answered with Failed.
     ''' </summary>
-    Private Shared Function Create_Command(ByVal SQL As String, ByVal Values() As Object) As SqliteCommand
-        Dim Connection As New SqliteConnection(SQLite_ConnectionString)
-        Connection.Open()
-        Dim Command As New SqliteCommand(SQL, Connection)
-        AddHandler Command.Disposed, Sub() Connection.Dispose()
-        For i As Integer = 0 To Values.Length - 1
-            Command.Parameters.AddWithValue("@p" & i, Values(i))
-        Next
-        Return Command
+    Private Shared Function Run(Of T)(ByVal Member As String, ByVal SQL As String, ByVal ShowMessage As Boolean, ByVal Values() As Object,
+                                      ByVal Failed As T, ByVal Work As Func(Of SqliteCommand, T)) As T
+        Try
+            Using Connection As New SqliteConnection(SQLite_ConnectionString), Command As New SqliteCommand(SQL, Connection)
+                Connection.Open()
+                For i As Integer = 0 To Values.Length - 1
+                    Command.Parameters.AddWithValue("@p" & i, Values(i))
+                Next
+                Return Work(Command)
+            End Using
+        Catch ex As Exception
+            Report_Error(Member, ex, SQL, ShowMessage)
+            Return Failed
+        End Try
     End Function
 
     Private Shared Sub Report_Error(ByVal Member As String, ByVal ex As Exception, ByVal SQL As String, ByVal ShowMessage As Boolean)
