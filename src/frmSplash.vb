@@ -81,6 +81,7 @@ Public NotInheritable Class frmSplash
                 ERROR_INIT = "DATABASE"
             End If
         Catch ex As Exception
+            ERROR_INIT = "UNEXPECTED"
             MsgBox("Unexpected Error in bw_DoWork: " & vbNewLine & ex.Message, MsgBoxStyle.Critical)
         End Try
 

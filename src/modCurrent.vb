@@ -30,7 +30,8 @@ Module modCurrent
     ''' </summary>
     Public ESC_Hidden As Boolean = False
     ''' <summary>
-    ''' The splash worker sets "DATABASE" or "INVALID USER"; otherwise left unset by it.
+    ''' The splash worker sets "DATABASE", "INVALID USER" or, when a step throws, "UNEXPECTED";
+    ''' otherwise left unset by it.
     ''' </summary>
     Public ERROR_INIT As String
 

@@ -44,6 +44,18 @@ Public Class StartTests
     End Sub
 
     <Fact>
+    Public Sub Start_ConfigurationThatCannotBeLoaded_IsRecordedAsFailedAndTheProgramCloses()
+        OnUi(Sub()
+                 Fresh_Database()
+                 SaveConfigValue("LogErrorsOnly", "vielleicht")
+                 Dim Main As frmMain = Start_Main()
+                 Assert.Contains("Unexpected Error in bw_DoWork", AllMessages())
+                 Assert.Equal("UNEXPECTED", ERROR_INIT)
+                 Assert.True(WaitFor(Function() Main.IsDisposed))
+             End Sub)
+    End Sub
+
+    <Fact>
     Public Sub Tray_DoubleClickShowsTheWindowUntilTheTimerAndMinimierenHides()
         OnUi(Sub()
                  Fresh_Database()
