@@ -123,18 +123,21 @@ Public Class ClassLayout
     ''' </summary>
     Public Sub Save(ByVal settings As List(Of ClassSetting))
         Dim xmlWriter As System.Xml.XmlWriter = System.Xml.XmlWriter.Create(_filename, Me._settings)
-        xmlWriter.WriteStartDocument()
-        xmlWriter.WriteStartElement("Settings")
-        For Each s As ClassSetting In settings
-            xmlWriter.WriteStartElement("Setting")
-            xmlWriter.WriteAttributeString("name", s._name)
-            xmlWriter.WriteAttributeString("value", s._value.ToString)
+        Try
+            xmlWriter.WriteStartDocument()
+            xmlWriter.WriteStartElement("Settings")
+            For Each s As ClassSetting In settings
+                xmlWriter.WriteStartElement("Setting")
+                xmlWriter.WriteAttributeString("name", s._name)
+                xmlWriter.WriteAttributeString("value", s._value.ToString)
+                xmlWriter.WriteEndElement()
+            Next
             xmlWriter.WriteEndElement()
-        Next
-        xmlWriter.WriteEndElement()
-        xmlWriter.WriteEndDocument()
-        xmlWriter.Dispose()
-        xmlWriter.Close()
+            xmlWriter.WriteEndDocument()
+        Finally
+            xmlWriter.Dispose()
+            xmlWriter.Close()
+        End Try
     End Sub
 
     ''' <summary>
@@ -147,17 +150,20 @@ Public Class ClassLayout
             Return settings
         End If
         Me._reader = System.Xml.XmlReader.Create(_filename)
-        While Me._reader.Read()
-            If Me._reader.IsStartElement() Then
-                If (Me._reader.Name = "Setting") Then
-                    Dim name As String = Me._reader("name")
-                    Dim s As New ClassSetting(name, Me._reader("value"))
-                    settings.Add(s)
+        Try
+            While Me._reader.Read()
+                If Me._reader.IsStartElement() Then
+                    If (Me._reader.Name = "Setting") Then
+                        Dim name As String = Me._reader("name")
+                        Dim s As New ClassSetting(name, Me._reader("value"))
+                        settings.Add(s)
+                    End If
                 End If
-            End If
-        End While
-        Me._reader.Dispose()
-        Me._reader.Close()
+            End While
+        Finally
+            Me._reader.Dispose()
+            Me._reader.Close()
+        End Try
         Return settings
     End Function
 
