@@ -61,7 +61,7 @@ Public Class frmMain
                 Else
 
                     If Not LogErrorsOnly Then
-                        DD_LIB_Standards.clsLogger.Add(" >> " & Now.ToString & " - No regex-match for cliboardtext '" & Matched_values.Groups(0).Value & "'", False)
+                        DD_LIB_Standards.clsLogger.Add(" >> " & Now.ToString & " - No regex-match for cliboardtext '" & CLIPBOARD_TEXT & "'", False)
                     End If
 
                 End If
