@@ -142,7 +142,7 @@ Public Class frmMain
             My.Settings.Save()
 
         Catch ex As Exception
-
+            clsLogger.Add("Unexpected Error in frmMain_FormClosing: " & ex.Message, True)
         End Try
 
         Try
