@@ -198,9 +198,8 @@ Public Class frmMain
 #Region "HotKey_Functions"
 
     Private Sub ReceiveHotKey(ByVal HotKeyID As String) Handles Hotkey.HotKeyPressed
-        ' Only the flag changes here. The tray item's Tag, text and image keep their previous
-        ' state.
-        Call Change_Monitoring_State()
+        ' Goes through the tray item, so that its Tag, text and image follow the state.
+        Call tsmiChangeState_Click(tsmiChangeState, EventArgs.Empty)
     End Sub
 
     ' start or stop Monitoring
