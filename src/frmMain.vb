@@ -294,11 +294,12 @@ Public Class frmMain
 
     Private Sub btnAdminConfig_Click(sender As Object, e As EventArgs) Handles btnAdminConfig.Click
         TimerClose.Stop()
+        Dim monitoring_was_active As Boolean = MONITORING_ACTIVE
         MONITORING_ACTIVE = False
-        ' After the dialog closes, monitoring is switched on no matter what its state was before.
+        ' After the dialog closes, monitoring returns to the state it had before.
         frmAdministration.ShowDialog()
         TimerClose.Start()
-        MONITORING_ACTIVE = True
+        MONITORING_ACTIVE = monitoring_was_active
     End Sub
 
     Private Sub TimerClose_Tick(sender As Object, e As EventArgs) Handles TimerClose.Tick
