@@ -12,7 +12,7 @@ Public Class frmMain
     Dim PID As Integer
     Private WithEvents _Watcher As ClipboardWatcher
 
-    Private Sub frmClipboardWatch_Disposed(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Disposed
+    Private Sub frmMain_Disposed(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Disposed
         _Watcher.Dispose()
     End Sub
 
@@ -255,7 +255,7 @@ Public Class frmMain
     End Sub
 
     ' minimize
-    Private Sub NotifyIcon1_DoubleClick(sender As Object, e As EventArgs) Handles NotifyIconMain.DoubleClick
+    Private Sub NotifyIconMain_DoubleClick(sender As Object, e As EventArgs) Handles NotifyIconMain.DoubleClick
         If Me.Visible = False Then
             Me.BringToFront()
             ' Setting Visible raises VisibleChanged, which stops TimerClose, so the timer must be

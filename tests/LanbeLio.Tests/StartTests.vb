@@ -62,7 +62,7 @@ Public Class StartTests
                  Dim Main As frmMain = Start_Main()
                  Main.Hide()
                  Main.TimerClose.Interval = 300
-                 Dim Double_Click = GetType(frmMain).GetMethod("NotifyIcon1_DoubleClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+                 Dim Double_Click = GetType(frmMain).GetMethod("NotifyIconMain_DoubleClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
                  Double_Click.Invoke(Main, {Main.NotifyIconMain, EventArgs.Empty})
                  Assert.True(Main.Visible)
                  Assert.True(Main.TimerClose.Enabled)
