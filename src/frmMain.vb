@@ -26,7 +26,6 @@ Public Class frmMain
             Exit Sub
         End If
 
-        Dim iData As IDataObject = Clipboard.GetDataObject()
         Dim bFound As Boolean = False
         CLIPBOARD_TEXT = Windows.Forms.Clipboard.GetText
 
