@@ -46,8 +46,7 @@ Public NotInheritable Class frmSplash
     ''' Integer.
     ''' </summary>
     Private Function CalcProgress(_step As Integer)
-        Dim result = _step * (100.0 / InitSteps)
-        Return result
+        Return _step * (100.0 / InitSteps)
     End Function
 
     ''' <summary>
