@@ -136,7 +136,6 @@ Public Class ClassLayout
             xmlWriter.WriteEndDocument()
         Finally
             xmlWriter.Dispose()
-            xmlWriter.Close()
         End Try
     End Sub
 
@@ -162,7 +161,6 @@ Public Class ClassLayout
             End While
         Finally
             Me._reader.Dispose()
-            Me._reader.Close()
         End Try
         Return settings
     End Function
