@@ -200,25 +200,6 @@ Public Class frmMain
         ' Goes through the tray item, so that its Tag, text and image follow the state.
         Call tsmiChangeState_Click(tsmiChangeState, EventArgs.Empty)
     End Sub
-
-    ' start or stop Monitoring
-    Public Sub Change_Monitoring_State()
-
-        If MONITORING_ACTIVE = True Then
-
-            ' switch state
-            NotifyIconMain.ShowBalloonTip(30000, "Clipboard Watcher", "Clipboard-Watcher wurde inaktiviert!", ToolTipIcon.Info)
-            MONITORING_ACTIVE = False
-
-        Else
-
-            ' switch state
-            MONITORING_ACTIVE = True
-            NotifyIconMain.ShowBalloonTip(30000, "Clipboard Watcher", "Clipboard-Watcher wurde wieder aktiviert!", ToolTipIcon.Info)
-
-        End If
-
-    End Sub
 #End Region
 
 
